@@ -669,7 +669,7 @@ Public Class EvidenceForm
                     ' A workbook must keep at least one sheet, so Sheet1 survives as WORK until
                     ' the real sheets exist, and is deleted after them.
                     .RenameSheet("Sheet1", "WORK")
-                    .SetVisible(False)
+                    .SetExcelVisible(False)
 
                     '------------------------------------------------------------------------------------
                     ' 出力シート選択

@@ -1,0 +1,55 @@
+Imports System.Text
+
+Namespace Database
+''' <summary>
+''' Shows the CSV files written by EvidenceForm.ExportGridToCsv, one tab per file named after it.
+''' The first line of a file holds the column headers and each later line one grid row.
+''' </summary>
+Public Class PreviewForm
+
+    Public StrFIle() As String
+
+    Private Sub PreviewForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        Dim strLine() As String
+        Dim strValue() As String
+        Dim dgvSheet As DataGridView
+        Dim tabSheet As TabPage
+
+        If StrFIle Is Nothing Then Exit Sub
+
+        For Each strPath As String In StrFIle
+            '------------------------------------------------------------------------------------
+            ' シート名のタブ作成
+            '------------------------------------------------------------------------------------
+            tabSheet = New TabPage(Mid(strPath, InStrRev(strPath, "\") + 1))
+            dgvSheet = New DataGridView
+            dgvSheet.Dock = DockStyle.Fill
+            dgvSheet.AllowUserToAddRows = False
+            dgvSheet.ReadOnly = True
+            tabSheet.Controls.Add(dgvSheet)
+            SheetTabs.TabPages.Add(tabSheet)
+
+            '------------------------------------------------------------------------------------
+            ' CSV読込(1行目はヘッダー)
+            '------------------------------------------------------------------------------------
+            strLine = IO.File.ReadAllLines(strPath, Encoding.GetEncoding("Shift-Jis"))
+            For intRow As Integer = 0 To UBound(strLine)
+                strValue = Split(strLine(intRow), ",")
+                While dgvSheet.ColumnCount < strValue.Length
+                    dgvSheet.Columns.Add(CStr(dgvSheet.ColumnCount), "")
+                End While
+                If intRow = 0 Then
+                    For intCol As Integer = 0 To UBound(strValue)
+                        dgvSheet.Columns(intCol).HeaderText = strValue(intCol)
+                    Next
+                Else
+                    dgvSheet.Rows.Add(strValue)
+                End If
+            Next
+        Next
+
+    End Sub
+End Class
+
+End Namespace
