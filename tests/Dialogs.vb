@@ -70,6 +70,12 @@ Friend Module Dialogs
         Return frm
     End Function
 
+    Function Connected() As EvidenceForm
+        Dim frm As EvidenceForm = ShowEvidenceForm()
+        Assert.Empty(Run(Sub() frm.NewButton.PerformClick()))
+        Return frm
+    End Function
+
     ''' <summary>Runs SQL on the test database through the program's own OdbcDatabase.</summary>
     Sub Sql(ByVal ParamArray statements() As String)
         Dim db As New OdbcDatabase With {.UserId = User, .Password = Password, .DataSourceName = Dsn}
@@ -108,5 +114,16 @@ Friend Module Dialogs
         For i As Integer = 0 To last
             If frm.TableGrid.Item(frm.CheckColumn.Name, i).Value = True Then Invoke(frm, "GetTableData", i)
         Next
+    End Sub
+
+    ''' <summary>エビデンス終了 from behind the licence check: the steps EndEvidenceButton_Click takes after it.</summary>
+    Sub Export(ByVal frm As EvidenceForm)
+        Invoke(frm, "InitilizeExcel")
+        For i As Integer = 0 To frm.TableGrid.Rows.Count - 2
+            If frm.TableGrid.Item(frm.CheckColumn.Name, i).Value = True Then
+                Invoke(frm, "WriteSheetData", frm.TableGrid.Item(frm.TableNameColumn.Name, i).Value, frm.TableGrid.Item(frm.WhereColumn.Name, i).Value)
+            End If
+        Next
+        CType(Field(frm, "cExcel"), ExcelSession).SetExcelVisible(True)
     End Sub
 End Module

@@ -1,11 +1,5 @@
 Public Class EvidenceFormTests
 
-    Private Shared Function Connected() As EvidenceForm
-        Dim frm As EvidenceForm = ShowEvidenceForm()
-        Assert.Empty(Run(Sub() frm.NewButton.PerformClick()))
-        Return frm
-    End Function
-
     <Fact>
     Public Sub NewConnectsWithGoodSettingsAndShowsTheDriverMessageOnAWrongPassword()
         Dim frm As EvidenceForm = ShowEvidenceForm()

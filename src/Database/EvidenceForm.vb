@@ -360,6 +360,47 @@ Public Class EvidenceForm
     End Sub
 
     '========================================================================================
+    ' エビデンス終了(Excel出力)
+    '
+    '   [arguments]
+    '                   1 : ｘ
+    '                   2 : ｘ
+    '========================================================================================
+    Private Sub EndEvidenceButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndEvidenceButton.Click
+
+        Dim intCnt As Integer
+
+        Try
+            If GetChkType() = False Then Exit Sub
+
+            LicenseCheck.CheckLicenseFile()
+
+            ExcelMessageLabel.Visible = True
+            ExcelMessageLabel.Refresh()
+
+            InitilizeExcel()
+
+            With TableGrid
+                For intCnt = 0 To .Rows.Count - 2
+                    If .Item(CheckColumn.Name, intCnt).Value = True Then
+                        WriteSheetData(ToText(.Item(TableNameColumn.Name, intCnt).Value), ToText(.Item(WhereColumn.Name, intCnt).Value))
+                    End If
+                Next
+            End With
+
+            '------------------------------------------------------------------------------------
+            ' Excelをユーザーに渡す
+            '------------------------------------------------------------------------------------
+            cExcel.SetExcelVisible(True)
+
+        Catch irrEx As Exception
+            ShowError(irrEx)
+        Finally
+            ExcelMessageLabel.Visible = False
+        End Try
+    End Sub
+
+    '========================================================================================
     ' エビデンス開始時のチェック処理メソッド
     '
     '   [arguments]
