@@ -24,7 +24,11 @@ Public Class EvidenceFormTests
             keys(i).Text = "k" & (i + 1)
         Next
         AddRow(frm, True, "顧客", "select *" & vbCrLf & "from customer")
-        AddRow(frm, False, "T2", "select 1")
+        ' T2's 対象 cell is left as a typed row leaves it (Nothing).
+        Dim typed As Integer = frm.TableGrid.Rows.Add()
+        frm.TableGrid.Item(frm.TableNameColumn.Name, typed).Value = "T2"
+        frm.TableGrid.Item(frm.WhereColumn.Name, typed).Value = "select 1"
+        AddRow(frm, False, "T3", "select 3")
         Assert.Equal({"保存しました"}, Run(Sub() frm.SaveButton.PerformClick(), ChooseFile(frm.SaveDialog, path)))
         frm.Close()
 
@@ -36,10 +40,10 @@ Public Class EvidenceFormTests
         Assert.False(opened.AutoCheckBox.Checked)
         Assert.Equal({"k1", "k2", "k3", "k4", "k5", "k6"}, {opened.Key1Box.Text, opened.Key2Box.Text, opened.Key3Box.Text, opened.Key4Box.Text, opened.Key5Box.Text, opened.Key6Box.Text})
         Dim grid As DataGridView = opened.TableGrid
-        Assert.Equal(3, grid.Rows.Count)
-        Assert.Equal({True, False}, {grid.Item(0, 0).Value, grid.Item(0, 1).Value})
-        Assert.Equal({"顧客", "T2"}, {grid.Item(1, 0).Value, grid.Item(1, 1).Value})
-        Assert.Equal("select *" & vbCrLf & "from customer", grid.Item(2, 0).Value)
+        Assert.Equal(4, grid.Rows.Count)
+        Assert.Equal({True, False, False}, {grid.Item(0, 0).Value, grid.Item(0, 1).Value, grid.Item(0, 2).Value})
+        Assert.Equal({"顧客", "T2", "T3"}, {grid.Item(1, 0).Value, grid.Item(1, 1).Value, grid.Item(1, 2).Value})
+        Assert.Equal({"select *" & vbCrLf & "from customer", "select 1", "select 3"}, {grid.Item(2, 0).Value, grid.Item(2, 1).Value, grid.Item(2, 2).Value})
         Assert.True(opened.EvidenceGroup.Enabled)
         opened.Close()
     End Sub

@@ -839,7 +839,7 @@ Public Class EvidenceForm
                     ' Each row is check;name;SQL, with the SQL's line breaks stored as tabs and
                     ' restored below.
                     strBuf = Split(strRecord(intCnt), ";")
-                    .Item(CheckColumn.Name, intLoop).Value = CBool(strBuf(0))
+                    .Item(CheckColumn.Name, intLoop).Value = strBuf(0) <> "" AndAlso CBool(strBuf(0))
                     .Item(TableNameColumn.Name, intLoop).Value = strBuf(1)
                     .Item(WhereColumn.Name, intLoop).Value = Replace(strBuf(2), ControlChars.Tab, ControlChars.CrLf)
                     intLoop = intLoop + 1
