@@ -30,6 +30,7 @@ Public Class EvidenceFormTests
         frm.TableGrid.Item(frm.WhereColumn.Name, typed).Value = "select 1"
         AddRow(frm, False, "T3", "select 3")
         Assert.Equal({"保存しました"}, Run(Sub() frm.SaveButton.PerformClick(), ChooseFile(frm.SaveDialog, path)))
+        Assert.NotEqual(Password, IO.File.ReadAllLines(path)(1))
         frm.Close()
 
         Dim opened As New EvidenceForm
@@ -112,13 +113,23 @@ Public Class EvidenceFormTests
         Assert.StartsWith("2回目 ", grid.Item(0, 5).Value)
         Assert.Equal({"b", "変更"}, {grid.Item(1, 7).Value, grid.Item(1, 8).Value})
         Assert.Equal({"", "", "", "*"}, {grid.Item(0, 7).Tag, grid.Item(1, 7).Tag, grid.Item(0, 8).Tag, grid.Item(1, 8).Tag})
+
+        ' 開く of a settings file starts the session's runs and workbook anew.
+        Export(frm)
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".lob")
+        Run(Sub() frm.SaveButton.PerformClick(), ChooseFile(frm.SaveDialog, path))
+        Assert.Empty(Run(Sub() frm.OpenButton.PerformClick(), ChooseFile(frm.OpenDialog, path)))
+        IO.File.Delete(path)
+        Assert.False(Field(frm, "blExcel"))
+        Capture(frm)
+        Assert.Equal(1, Field(frm, "gCount"))
         frm.Close()
     End Sub
 
     <Fact>
     Public Sub PreviewShowsTheCsvWrittenFromTheHiddenGrid()
         Sql("DROP TABLE IF EXISTS ev_preview", "CREATE TABLE ev_preview (id INT, name VARCHAR(20))",
-            "INSERT INTO ev_preview VALUES (1, '山田'), (2, NULL)")
+            "INSERT INTO ev_preview VALUES (1, '山田'), (2, NULL), (3, 'x,y\nz')")
         Dim frm As EvidenceForm = Connected()
         AddRow(frm, True, "顧客", "select id, name from ev_preview order by id")
         Capture(frm)
@@ -133,6 +144,7 @@ Public Class EvidenceFormTests
         Dim grid As DataGridView = tab.Controls(0)
         Assert.StartsWith("1回目 ", grid.Item(0, 0).Value)
         Assert.Equal({"id", "name", "1", "山田", "2", ""}, {grid.Item(0, 1).Value, grid.Item(1, 1).Value, grid.Item(0, 2).Value, grid.Item(1, 2).Value, grid.Item(0, 3).Value, grid.Item(1, 3).Value})
+        Assert.Equal({"3", "x,y" & vbLf & "z"}, {grid.Item(0, 4).Value, grid.Item(1, 4).Value})
         preview.Close()
         frm.Close()
     End Sub

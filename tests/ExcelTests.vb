@@ -38,11 +38,12 @@ Public Class ExcelSessionTests
         Dim xl As New ExcelSession With {.WorkbookFilePath = path}
         Assert.False(xl.OpenWorkbook())
 
-        xl.StartExcel()
+        Assert.True(xl.StartExcel())
         Assert.True(xl.RenameSheet("Sheet2", "明細"))
         Assert.True(xl.SetCellValue(3, 2, "値" & vbCrLf & "二行"))
         Assert.True(xl.SetRangeInteriorColor("B3", ExcelSession.ColorIndex.Yellow))
         Assert.True(xl.SaveAs(path))
+        Assert.True(xl.SaveAndClose())
         xl.Dispose()
 
         Dim reopened As New ExcelSession With {.WorkbookFilePath = path}
@@ -60,6 +61,7 @@ Public Class ExcelSessionTests
     Public Sub SheetsAreAddedRenamedSelectedAndDeletedByNameAndByIndex()
         Dim xl As New ExcelSession
         xl.StartExcel()
+        Assert.True(xl.SelectSheet(2))
         Assert.True(xl.AddSheet("追加"))
         Assert.Equal(4, xl.GetSheetCount())
         Assert.True(xl.SelectSheet(1))
@@ -70,8 +72,8 @@ Public Class ExcelSessionTests
         Assert.False(xl.SelectSheet(9))
         Assert.False(xl.RenameSheet("Sheet9", "九"))
 
-        xl.DeleteSheet("二")
-        xl.DeleteSheet(1)
+        Assert.True(xl.DeleteSheet("二"))
+        Assert.True(xl.DeleteSheet(1))
         Assert.Equal(2, xl.GetSheetCount())
         Assert.True(xl.SelectSheet("Sheet1"))
         Assert.False(xl.SelectSheet("追加"))
@@ -89,6 +91,41 @@ Public Class ExcelSessionTests
         Assert.True(xl.ProtectSheet("pw"))
         Assert.False(xl.UnprotectSheet("wrong"))
         Assert.True(xl.UnprotectSheet("pw"))
+        xl.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CellMethodsTakeTheRowBeforeTheColumn()
+        Dim xl As New ExcelSession
+        xl.StartExcel()
+        xl.SelectSheet(1)
+        Assert.True(xl.SetCellValue(iColumn:=2, iRow:=5, strValue:="値"))
+        Assert.Equal("値", xl.GetRangeText("B5"))
+        xl.SetRangeValue("C4", "x")
+        Assert.Equal("x", xl.GetCellText(iColumn:=3, iRow:=4))
+        Assert.True(xl.SetFontRange(iColumn:=2, iRow:=5, strFontName:="ＭＳ Ｐゴシック", nFontSize:=11, bBlod:=True))
+        Assert.True(xl.CurrentSheet.Range("B5").Font.Bold)
+        Assert.True(xl.SetCellNumberFormat(iColumn:=2, iRow:=5, strFormat:="0.00"))
+        Assert.Equal("0.00", xl.CurrentSheet.Range("B5").NumberFormatLocal)
+        Assert.True(xl.SetCellInteriorColor(iColumn:=2, iRow:=5, eColor:=ExcelSession.ColorIndex.Yellow))
+        Assert.Equal(6, xl.CurrentSheet.Range("B5").Interior.ColorIndex)
+        xl.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PrintSheetPrintsTheGivenNumberOfCopies()
+        Dim xl As New ExcelSession
+        xl.StartExcel()
+        xl.SelectSheet(1)
+        Dim printed As New IO.StringWriter
+        Dim standardOutput As IO.TextWriter = Console.Out
+        Console.SetOut(printed)
+        Try
+            Assert.True(xl.PrintSheet(2, 1, 1))
+        Finally
+            Console.SetOut(standardOutput)
+        End Try
+        Assert.Equal(2, Split(printed.ToString(), "[Sheet1]").Length - 1)
         xl.Dispose()
     End Sub
 

@@ -29,5 +29,9 @@ Public Class OdbcDatabaseTests
         Assert.Equal("information_schema", db.CurrentDatabase)
         Assert.False(db.SelectDatabase("no_such_database", msg))
         Assert.True(db.Close())
+
+        Assert.True(db.Open(False, msg), msg)
+        db.Dispose()
+        Assert.Equal(ConnectionState.Closed, db.Connection.State)
     End Sub
 End Class

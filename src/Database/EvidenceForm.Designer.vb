@@ -237,7 +237,7 @@ Namespace Database
         'EndEvidenceButton
         '
         Me.EndEvidenceButton.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.EndEvidenceButton.ImageIndex = 2
+        Me.EndEvidenceButton.ImageIndex = 1
         Me.EndEvidenceButton.ImageList = Me.ButtonImages
         Me.EndEvidenceButton.Location = New System.Drawing.Point(169, 83)
         Me.EndEvidenceButton.Name = "btnEbiEnd"

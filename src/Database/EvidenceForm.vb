@@ -1,5 +1,6 @@
 Option Explicit On
 Imports System.Text
+Imports System.Security.Cryptography
 
 Namespace Database
 ''' <summary>
@@ -200,6 +201,7 @@ Public Class EvidenceForm
             drdReader.Close()
 
         Catch ex As Exception
+            ShowError(ex)
         End Try
 
     End Function
@@ -239,9 +241,10 @@ Public Class EvidenceForm
             strMsg = String.Empty
 
             ' The line order is the file format Open reads by index: user, password, ODBC name,
-            ' auto flag, keys 1 to 6, then one line per grid row.
+            ' auto flag, keys 1 to 6, then one line per grid row. The password is kept encrypted
+            ' for the current Windows user, in Base64.
             strMsg = strMsg & UserBox.Text & ControlChars.CrLf
-            strMsg = strMsg & PasswordBox.Text & ControlChars.CrLf
+            strMsg = strMsg & Convert.ToBase64String(ProtectedData.Protect(Encoding.UTF8.GetBytes(PasswordBox.Text), Nothing, DataProtectionScope.CurrentUser)) & ControlChars.CrLf
             strMsg = strMsg & OdbcBox.Text & ControlChars.CrLf
             strMsg = strMsg & AutoCheckBox.Checked.ToString & ControlChars.CrLf
 
@@ -312,8 +315,8 @@ Public Class EvidenceForm
                 ' DGV配列指定
                 '------------------------------------------------------------------------------------
                 For intCnt = LBound(cDgv) To UBound(cDgv)
-                    ' gCount is 1 only on the first run after GamenSyokika, and then every hidden
-                    ' grid is rebuilt. Later runs only create grids for rows added since.
+                    ' gCount is 1 only on the first run after GamenSyokika or 開く, and then every
+                    ' hidden grid is rebuilt. Later runs only create grids for rows added since.
                     If gCount = 1 Then
                         cDgv(intCnt) = Nothing
                         cDgv(intCnt) = New DataGridView
@@ -670,6 +673,7 @@ Public Class EvidenceForm
             StatusLabel.Text = String.Empty
 
         Catch ex As Exception
+            ShowError(ex)
         End Try
 
     End Function
@@ -681,7 +685,8 @@ Public Class EvidenceForm
 
             InitilizeExcel = False
 
-            ' The workbook is built once per session, and blExcel is cleared only by GamenSyokika.
+            ' The workbook is built once per session, and blExcel is cleared only by GamenSyokika
+            ' and 開く.
             ' Sheets are therefore created only for rows ticked when this first runs.
             If blExcel = False Then
                 '------------------------------------------------------------------------------------
@@ -806,16 +811,24 @@ Public Class EvidenceForm
             strRecord = Split(My.Computer.FileSystem.ReadAllText(OpenDialog.FileName, Encoding.GetEncoding("Shift-Jis")), ControlChars.CrLf)
 
             UserBox.Text = strRecord(0)
-            PasswordBox.Text = strRecord(1)
+            Try
+                PasswordBox.Text = Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(strRecord(1)), Nothing, DataProtectionScope.CurrentUser))
+            Catch ex As Exception
+                ' A file saved before the password was encrypted holds it as typed.
+                PasswordBox.Text = strRecord(1)
+            End Try
             OdbcBox.Text = strRecord(2)
             ' CBool reads the "True"/"False" text written by Boolean.ToString.
             AutoCheckBox.Checked = CBool(strRecord(3))
 
             ' Connects at once. The run controls stay disabled if this fails, and Preview stays
-            ' off until a run has produced data.
+            ' off until a run has produced data. The next run counts as the first and the next
+            ' export builds a new workbook, as after GamenSyokika.
             If ConnectDatabase() = True Then
                 EvidenceGroup.Enabled = True
                 PreviewButton.Enabled = False
+                gCount = 0
+                blExcel = False
             End If
 
             Key1Box.Text = strRecord(4)
@@ -837,8 +850,8 @@ Public Class EvidenceForm
                 For intCnt = 10 To UBound(strRecord) - 1
                     .Rows.Add()
                     ' Each row is check;name;SQL, with the SQL's line breaks stored as tabs and
-                    ' restored below.
-                    strBuf = Split(strRecord(intCnt), ";")
+                    ' restored below; the SQL keeps any semicolons of its own.
+                    strBuf = Split(strRecord(intCnt), ";", 3)
                     .Item(CheckColumn.Name, intLoop).Value = strBuf(0) <> "" AndAlso CBool(strBuf(0))
                     .Item(TableNameColumn.Name, intLoop).Value = strBuf(1)
                     .Item(WhereColumn.Name, intLoop).Value = Replace(strBuf(2), ControlChars.Tab, ControlChars.CrLf)
@@ -1158,7 +1171,8 @@ Public Class EvidenceForm
                 For intRowCnt = 0 To .RowCount - 1
                     strRowBuf = String.Empty
                     For intColCnt = 0 To .ColumnCount - 1
-                        strRowBuf = strRowBuf & ToText(.Item(intColCnt, intRowCnt).Value) & ","
+                        ' Each value is quoted, its quotes doubled, so commas and line breaks stay in it.
+                        strRowBuf = strRowBuf & """" & Replace(ToText(.Item(intColCnt, intRowCnt).Value), """", """""") & ""","
                     Next
 
                     If strRowBuf <> String.Empty Then
@@ -1247,6 +1261,7 @@ Public Class EvidenceForm
             End With
 
         Catch irrEX As Exception
+            ShowError(irrEX)
         End Try
 
     End Sub

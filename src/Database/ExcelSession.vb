@@ -238,6 +238,7 @@ Public Class ExcelSession
             ' held by this object is simply replaced in the fields.
             Workbook = Workbooks.Add
             Worksheets = Workbook.Worksheets
+            StartExcel = True
         Catch Exc As Exception
             HandleException(Exc)
         End Try
@@ -305,6 +306,7 @@ Public Class ExcelSession
             ' edits.
             Workbook.Saved = True
             Workbook.Close()
+            ReleaseObject(Workbook)
             SaveAndClose = True
         Catch Exc As Exception
             HandleException(Exc)
@@ -319,10 +321,12 @@ Public Class ExcelSession
         Try
             SaveAndQuit = False
             ' Same as SaveAndClose: nothing is written, and the application is quit as well. The
-            ' COM references stay held until Dispose releases them.
+            ' sheet and collection references stay held until Dispose releases them.
             Workbook.Saved = True
             Workbook.Close()
+            ReleaseObject(Workbook)
             ExcelApplication.Quit()
+            ReleaseObject(ExcelApplication)
             SaveAndQuit = True
         Catch Exc As Exception
             HandleException(Exc)
@@ -418,7 +422,7 @@ Public Class ExcelSession
         Try
             AddSheet = False
             '新規シートの追加
-            CurrentSheet = Worksheets.Add
+            CurrentSheet = Worksheets.Add(Before:=Worksheets.Item(1))
             ' The name is given to whatever sheet is at position 1 after the add, and CurrentSheet
             ' ends up pointing at that sheet.
             CurrentSheet = Worksheets.Item(1)
@@ -457,6 +461,7 @@ Public Class ExcelSession
             ' Alerts are off, so deletion is not confirmed. Deleting the only remaining sheet
             ' fails and is reported through HandleException.
             CurrentSheet.Delete()
+            DeleteSheet = True
         Catch Exc As Exception
             HandleException(Exc)
         End Try
@@ -472,6 +477,7 @@ Public Class ExcelSession
             CurrentSheet = Worksheets.Item(index)
             ' Index is 1-based, as in SelectSheet.
             CurrentSheet.Delete()
+            DeleteSheet = True
         Catch Exc As Exception
             HandleException(Exc)
         End Try
@@ -492,14 +498,14 @@ Public Class ExcelSession
     ''' <summary>
     ''' セルに値を設定する
     ''' </summary>
-    ''' <param name="iColumn">設定するセルの列番号</param>
     ''' <param name="iRow">設定するセルの行番号</param>
+    ''' <param name="iColumn">設定するセルの列番号</param>
     ''' <param name="strValue">設定する値</param>
     ''' <returns>処理結果</returns>
-    Public Function SetCellValue(ByVal iColumn As Integer, ByVal iRow As Integer, ByVal strValue As String) As Boolean
+    Public Function SetCellValue(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal strValue As String) As Boolean
         Try
             SetCellValue = False
-            CurrentSheet.Cells(iColumn, iRow).Value = strValue
+            CurrentSheet.Cells(iRow, iColumn).Value = strValue
             SetCellValue = True
         Catch Exc As Exception
             HandleException(Exc)
@@ -545,16 +551,16 @@ Public Class ExcelSession
     ''' <summary>
     ''' 指定したセルの値を返す
     ''' </summary>
-    ''' <param name="iColumn">取得するセルの列番号</param>
     ''' <param name="iRow">取得するセルの行番号</param>
+    ''' <param name="iColumn">取得するセルの列番号</param>
     ''' <returns>指定されたセルの値</returns>
-    Public Function GetCellText(ByVal iColumn As Integer, ByVal iRow As Integer) As String
+    Public Function GetCellText(ByVal iRow As Integer, ByVal iColumn As Integer) As String
         GetCellText = String.Empty
         Try
             ' An empty cell gives Nothing, and the method then returns an empty string instead of
             ' throwing.
-            If CurrentSheet.Cells(iColumn, iRow).Value IsNot Nothing Then
-                GetCellText = CurrentSheet.Cells(iColumn, iRow).Value.ToString
+            If CurrentSheet.Cells(iRow, iColumn).Value IsNot Nothing Then
+                GetCellText = CurrentSheet.Cells(iRow, iColumn).Value.ToString
             End If
         Catch Exc As Exception
             HandleException(Exc)
@@ -828,18 +834,18 @@ Public Class ExcelSession
     ''' <summary>
     ''' 指定されたセルのフォントを設定する
     ''' </summary>
-    ''' <param name="iColumn">設定するセルの列番号</param>
     ''' <param name="iRow">設定するセルの行番号</param>
+    ''' <param name="iColumn">設定するセルの列番号</param>
     ''' <param name="strFontName">フォント名</param>
     ''' <param name="nFontSize">ポイント数</param>
     ''' <param name="bBlod">太字にするか否か</param>
     ''' <param name="bItalic">斜体にするか否か</param>
     ''' <param name="bUnderline">下線を付けるか否か</param>
     ''' <returns>処理結果</returns>
-    Public Function SetFontRange(ByVal iColumn As Integer, ByVal iRow As Integer, ByVal strFontName As String, ByVal nFontSize As Integer, Optional ByVal bBlod As Boolean = False, Optional ByVal bItalic As Boolean = False, Optional ByVal bUnderline As Boolean = False) As Boolean
+    Public Function SetFontRange(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal strFontName As String, ByVal nFontSize As Integer, Optional ByVal bBlod As Boolean = False, Optional ByVal bItalic As Boolean = False, Optional ByVal bUnderline As Boolean = False) As Boolean
         Try
             SetFontRange = False
-            With CurrentSheet.Cells(iColumn, iRow).Font
+            With CurrentSheet.Cells(iRow, iColumn).Font
                 .Name = strFontName
                 .Size = nFontSize
                 .Bold = bBlod
@@ -855,17 +861,17 @@ Public Class ExcelSession
     ''' <summary>
     ''' 指定されたセルの表示書式を設定する
     ''' </summary>
-    ''' <param name="iColumn">設定するセルの列番号</param>
     ''' <param name="iRow">設定するセルの行番号</param>
+    ''' <param name="iColumn">設定するセルの列番号</param>
     ''' <param name="strFormat">設定する書式</param>
     ''' <returns>処理結果</returns>
-    Public Function SetCellNumberFormat(ByVal iColumn As Integer, ByVal iRow As Integer, ByVal strFormat As String) As Boolean
+    Public Function SetCellNumberFormat(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal strFormat As String) As Boolean
         Try
             SetCellNumberFormat = False
             ' Range.Select only works on the active sheet, so the sheet is selected first. The
             ' format is then applied through Selection, using locale-specific format codes.
             CurrentSheet.Select()
-            CurrentSheet.Cells(iColumn, iRow).Select()
+            CurrentSheet.Cells(iRow, iColumn).Select()
             ExcelApplication.Selection.NumberFormatLocal = strFormat
             SetCellNumberFormat = True
         Catch Exc As Exception
@@ -913,14 +919,14 @@ Public Class ExcelSession
     ''' <summary>
     ''' 指定されたセルの背景色を設定する
     ''' </summary>
-    ''' <param name="iColumn">設定するセルの列番号</param>
     ''' <param name="iRow">設定するセルの行番号</param>
+    ''' <param name="iColumn">設定するセルの列番号</param>
     ''' <param name="eColor">設定する内容</param>
     ''' <returns>処理結果</returns>
-    Public Function SetCellInteriorColor(ByVal iColumn As Integer, ByVal iRow As Integer, ByVal eColor As ExcelSession.ColorIndex) As Boolean
+    Public Function SetCellInteriorColor(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal eColor As ExcelSession.ColorIndex) As Boolean
         Try
             SetCellInteriorColor = False
-            CurrentSheet.Cells(iColumn, iRow).Interior.ColorIndex = eColor
+            CurrentSheet.Cells(iRow, iColumn).Interior.ColorIndex = eColor
             SetCellInteriorColor = True
         Catch Exc As Exception
             HandleException(Exc)
@@ -1069,18 +1075,18 @@ Public Class ExcelSession
             ' Trim turns Nothing into an empty string, so an unset, empty or blank PageRange is
             ' all treated alike and left out of the call.
             If Trim(PageRange) = String.Empty Then
-                ' An iFrom of 0 means the second PrintOut argument is left out, so Excel uses its
-                ' default for it.
+                ' An iFrom of 0 means the first PrintOut argument (From) is left out, so Excel uses
+                ' its default for it.
                 If iFrom = 0 Then
-                    CurrentSheet.PrintOut(iCopies, , iTo)
+                    CurrentSheet.PrintOut(, iTo, iCopies)
                 Else
-                    CurrentSheet.PrintOut(iCopies, iFrom, iTo)
+                    CurrentSheet.PrintOut(iFrom, iTo, iCopies)
                 End If
             Else
                 If iFrom = 0 Then
-                    CurrentSheet.PrintOut(iCopies, , iTo, , PageRange)
+                    CurrentSheet.PrintOut(, iTo, iCopies, , PageRange)
                 Else
-                    CurrentSheet.PrintOut(iCopies, iFrom, iTo, , PageRange)
+                    CurrentSheet.PrintOut(iFrom, iTo, iCopies, , PageRange)
                 End If
             End If
             PrintSheet = True
@@ -1146,7 +1152,8 @@ Public Class ExcelSession
                 MessageBox.Show(strMessage, strCaption, eButtons, eIcon, eDefaultButton)
             End If
         Catch Exc As Exception
-            HandleException(Exc)
+            ' Not passed to HandleException, which would call this method again.
+            Exc = Nothing
         End Try
     End Sub
 

@@ -19,6 +19,7 @@ Public Class OdbcDatabase
 #Region "IDisposable Support"
     'Implement IDisposable.
     Public Overloads Sub Dispose() Implements IDisposable.Dispose
+        Close()
     End Sub
 #End Region
 
@@ -336,7 +337,8 @@ Public Class OdbcDatabase
 
             GetTableSchema = True
         Catch ex As Exception
-
+            pOutMessage = ex.Message
+            pStackTrace = ex.StackTrace
         End Try
 
 

@@ -3,7 +3,8 @@ Imports System.Text
 Namespace Database
 ''' <summary>
 ''' Shows the CSV files written by EvidenceForm.ExportGridToCsv, one tab per file named after it.
-''' The first line of a file holds the column headers and each later line one grid row.
+''' The first record of a file holds the column headers and each later record one grid row; a
+''' quoted value may hold commas and line breaks.
 ''' </summary>
 Public Class PreviewForm
 
@@ -11,7 +12,6 @@ Public Class PreviewForm
 
     Private Sub PreviewForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim strLine() As String
         Dim strValue() As String
         Dim dgvSheet As DataGridView
         Dim tabSheet As TabPage
@@ -33,20 +33,26 @@ Public Class PreviewForm
             '------------------------------------------------------------------------------------
             ' CSV読込(1行目はヘッダー)
             '------------------------------------------------------------------------------------
-            strLine = IO.File.ReadAllLines(strPath, Encoding.GetEncoding("Shift-Jis"))
-            For intRow As Integer = 0 To UBound(strLine)
-                strValue = Split(strLine(intRow), ",")
-                While dgvSheet.ColumnCount < strValue.Length
-                    dgvSheet.Columns.Add(CStr(dgvSheet.ColumnCount), "")
+            Using csvReader As New FileIO.TextFieldParser(strPath, Encoding.GetEncoding("Shift-Jis"))
+                csvReader.SetDelimiters(",")
+                csvReader.HasFieldsEnclosedInQuotes = True
+                csvReader.TrimWhiteSpace = False
+                Dim intRow As Integer = 0
+                While Not csvReader.EndOfData
+                    strValue = csvReader.ReadFields()
+                    While dgvSheet.ColumnCount < strValue.Length
+                        dgvSheet.Columns.Add(CStr(dgvSheet.ColumnCount), "")
+                    End While
+                    If intRow = 0 Then
+                        For intCol As Integer = 0 To UBound(strValue)
+                            dgvSheet.Columns(intCol).HeaderText = strValue(intCol)
+                        Next
+                    Else
+                        dgvSheet.Rows.Add(strValue)
+                    End If
+                    intRow = intRow + 1
                 End While
-                If intRow = 0 Then
-                    For intCol As Integer = 0 To UBound(strValue)
-                        dgvSheet.Columns(intCol).HeaderText = strValue(intCol)
-                    Next
-                Else
-                    dgvSheet.Rows.Add(strValue)
-                End If
-            Next
+            End Using
         Next
 
     End Sub

@@ -2,7 +2,7 @@
 ' CreateObject("Excel.Application") for App.Database.ExcelSession and has only the members that
 ' ExcelSession calls. Books live in memory; Save and SaveAs write them in a plain text form of this
 ' stand-in's own, which Workbooks.Open reads back. Where Excel would show something to a person
-' (Visible set True, PrintOut, PrintPreview) the sheets are written to standard output.
+' (Visible set True, PrintOut once per copy, PrintPreview) the sheets are written to standard output.
 
 ''' <summary>The application object that CreateObject("Excel.Application") creates.</summary>
 <Runtime.InteropServices.ProgId("Excel.Application")>
@@ -162,7 +162,9 @@ Public Class Workbook
         Save()
     End Sub
 
+    ''' <summary>As in Excel, a book that is already closed cannot be closed again.</summary>
     Public Sub Close(Optional ByVal SaveChanges As Object = Nothing)
+        If Not App.Workbooks.Books.Contains(Me) Then Throw New InvalidOperationException("The workbook is already closed.")
         If SaveChanges IsNot Nothing AndAlso CBool(SaveChanges) Then Save()
         App.Workbooks.Books.Remove(Me)
     End Sub
@@ -196,11 +198,11 @@ Public Class Worksheets
         End Get
     End Property
 
-    ''' <summary>Inserts a new SheetN before the active sheet and makes it active.</summary>
-    Public Function Add() As Worksheet
+    ''' <summary>Inserts a new SheetN before the given sheet, else before the active sheet, and makes it active.</summary>
+    Public Function Add(Optional ByVal Before As Object = Nothing) As Worksheet
         Book.SheetNumber += 1
         Dim sheet As New Worksheet(Book, "Sheet" & Book.SheetNumber)
-        List.Insert(Math.Max(0, List.IndexOf(Active)), sheet)
+        List.Insert(Math.Max(0, List.IndexOf(If(CType(Before, Worksheet), Active))), sheet)
         Active = sheet
         Return sheet
     End Function
@@ -285,7 +287,9 @@ Public Class Worksheet
 
     Public Sub PrintOut(Optional ByVal From As Object = Nothing, Optional ByVal [To] As Object = Nothing, Optional ByVal Copies As Object = Nothing,
                         Optional ByVal Preview As Object = Nothing, Optional ByVal ActivePrinter As Object = Nothing)
-        Print()
+        For copy As Integer = 1 To If(Copies Is Nothing, 1, CInt(Copies))
+            Print()
+        Next
     End Sub
 
     Public Sub PrintPreview(Optional ByVal EnableChanges As Object = Nothing)
