@@ -136,7 +136,7 @@ Public Class EvidenceFormTests
         Dim path As String = Field(frm, "gPath") & "顧客"
         Assert.True(frm.ExportGridToCsv(CType(Field(frm, "cDgv"), DataGridView())(0), path))
 
-        Dim preview As New PreviewForm With {.StrFIle = {path}}
+        Dim preview As New PreviewForm With {.StrFile = {path}}
         preview.Show()
         IO.File.Delete(path)
         Dim tab As TabPage = preview.SheetTabs.TabPages.Cast(Of TabPage).Single()

@@ -1238,7 +1238,7 @@ Public Class EvidenceForm
             ' プレビュー表示
             '------------------------------------------------------------------------------------
             With frmPreview
-                .StrFIle = strFile
+                .StrFile = strFile
                 .ShowDialog()
                 .Close()
 

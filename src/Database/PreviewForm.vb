@@ -8,7 +8,7 @@ Namespace Database
 ''' </summary>
 Public Class PreviewForm
 
-    Public StrFIle() As String
+    Public StrFile() As String
 
     Private Sub PreviewForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -16,9 +16,9 @@ Public Class PreviewForm
         Dim dgvSheet As DataGridView
         Dim tabSheet As TabPage
 
-        If StrFIle Is Nothing Then Exit Sub
+        If StrFile Is Nothing Then Exit Sub
 
-        For Each strPath As String In StrFIle
+        For Each strPath As String In StrFile
             '------------------------------------------------------------------------------------
             ' シート名のタブ作成
             '------------------------------------------------------------------------------------
