@@ -118,7 +118,7 @@ Friend Module Dialogs
 
     ''' <summary>エビデンス終了 from behind the licence check: the steps EndEvidenceButton_Click takes after it.</summary>
     Sub Export(ByVal frm As EvidenceForm)
-        Invoke(frm, "InitilizeExcel")
+        Invoke(frm, "InitializeExcel")
         For i As Integer = 0 To frm.TableGrid.Rows.Count - 2
             If frm.TableGrid.Item(frm.CheckColumn.Name, i).Value = True Then
                 Invoke(frm, "WriteSheetData", frm.TableGrid.Item(frm.TableNameColumn.Name, i).Value, frm.TableGrid.Item(frm.WhereColumn.Name, i).Value)

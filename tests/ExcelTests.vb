@@ -103,7 +103,7 @@ Public Class ExcelSessionTests
         Assert.Equal("値", xl.GetRangeText("B5"))
         xl.SetRangeValue("C4", "x")
         Assert.Equal("x", xl.GetCellText(iColumn:=3, iRow:=4))
-        Assert.True(xl.SetFontRange(iColumn:=2, iRow:=5, strFontName:="ＭＳ Ｐゴシック", nFontSize:=11, bBlod:=True))
+        Assert.True(xl.SetFontRange(iColumn:=2, iRow:=5, strFontName:="ＭＳ Ｐゴシック", nFontSize:=11, bBold:=True))
         Assert.True(xl.CurrentSheet.Range("B5").Font.Bold)
         Assert.True(xl.SetCellNumberFormat(iColumn:=2, iRow:=5, strFormat:="0.00"))
         Assert.Equal("0.00", xl.CurrentSheet.Range("B5").NumberFormatLocal)

@@ -381,7 +381,7 @@ Public Class EvidenceForm
             ExcelMessageLabel.Visible = True
             ExcelMessageLabel.Refresh()
 
-            InitilizeExcel()
+            InitializeExcel()
 
             With TableGrid
                 For intCnt = 0 To .Rows.Count - 2
@@ -678,12 +678,12 @@ Public Class EvidenceForm
 
     End Function
 
-    Private Function InitilizeExcel() As Boolean
+    Private Function InitializeExcel() As Boolean
         Dim intRowCnt As Integer
 
         Try
 
-            InitilizeExcel = False
+            InitializeExcel = False
 
             ' The workbook is built once per session, and blExcel is cleared only by GamenSyokika
             ' and 開く.
@@ -745,7 +745,7 @@ Public Class EvidenceForm
             End If
 
             GC.Collect()
-            InitilizeExcel = True
+            InitializeExcel = True
 
         Catch ex As Exception
         End Try

@@ -811,17 +811,17 @@ Public Class ExcelSession
     ''' <param name="strCell">設定対象のセル(A1形式)</param>
     ''' <param name="strFontName">フォント名</param>
     ''' <param name="nFontSize">ポイント数</param>
-    ''' <param name="bBlod">太字にするか否か</param>
+    ''' <param name="bBold">太字にするか否か</param>
     ''' <param name="bItalic">斜体にするか否か</param>
     ''' <param name="bUnderline">下線を付けるか否か</param>
     ''' <returns>処理結果</returns>
-    Public Function SetFont(ByVal strCell As String, ByVal strFontName As String, ByVal nFontSize As Integer, Optional ByVal bBlod As Boolean = False, Optional ByVal bItalic As Boolean = False, Optional ByVal bUnderline As Boolean = False) As Boolean
+    Public Function SetFont(ByVal strCell As String, ByVal strFontName As String, ByVal nFontSize As Integer, Optional ByVal bBold As Boolean = False, Optional ByVal bItalic As Boolean = False, Optional ByVal bUnderline As Boolean = False) As Boolean
         Try
             SetFont = False
             With CurrentSheet.Range(strCell).Font
                 .Name = strFontName
                 .Size = nFontSize
-                .Bold = bBlod
+                .Bold = bBold
                 .Italic = bItalic
                 .Underline = bUnderline
             End With
@@ -838,17 +838,17 @@ Public Class ExcelSession
     ''' <param name="iColumn">設定するセルの列番号</param>
     ''' <param name="strFontName">フォント名</param>
     ''' <param name="nFontSize">ポイント数</param>
-    ''' <param name="bBlod">太字にするか否か</param>
+    ''' <param name="bBold">太字にするか否か</param>
     ''' <param name="bItalic">斜体にするか否か</param>
     ''' <param name="bUnderline">下線を付けるか否か</param>
     ''' <returns>処理結果</returns>
-    Public Function SetFontRange(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal strFontName As String, ByVal nFontSize As Integer, Optional ByVal bBlod As Boolean = False, Optional ByVal bItalic As Boolean = False, Optional ByVal bUnderline As Boolean = False) As Boolean
+    Public Function SetFontRange(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal strFontName As String, ByVal nFontSize As Integer, Optional ByVal bBold As Boolean = False, Optional ByVal bItalic As Boolean = False, Optional ByVal bUnderline As Boolean = False) As Boolean
         Try
             SetFontRange = False
             With CurrentSheet.Cells(iRow, iColumn).Font
                 .Name = strFontName
                 .Size = nFontSize
-                .Bold = bBlod
+                .Bold = bBold
                 .Italic = bItalic
                 .Underline = bUnderline
             End With
