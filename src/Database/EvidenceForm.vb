@@ -42,11 +42,11 @@ Public Class EvidenceForm
 
         ' Appends one run of the query in TableGrid row intIndex to cDgv(intIndex). From the
         ' second run on, each cell is tagged "*" when it differs from the previous run.
-        Dim intLastChg As Integer
+        Dim intPrevRow As Integer
         Dim intDataCount As Integer
 
-        Dim sint As Integer
-        Dim eint As Integer
+        Dim intStartRow As Integer
+        Dim intRow As Integer
 
         Dim drdReader As Odbc.OdbcDataReader
 
@@ -114,29 +114,29 @@ Public Class EvidenceForm
                 .Rows.Add()
                 ' The offsets assume the hidden grid keeps its trailing new-entry row, which the
                 ' creation code never switches off, so after Rows.Add the added row sits at Count
-                ' - 2. The run header goes there, the field names go on the next added row at eint
-                ' - 1, and data starts at eint.
-                eint = .Rows.Count
-                .Item(0, eint - 2).Value = ToText(gCount) & "回目 " & Format(Now, "yyyy/MM/dd HH:mm:ss")
+                ' - 2. The run header goes there, the field names go on the next added row at
+                ' intRow - 1, and data starts at intRow.
+                intRow = .Rows.Count
+                .Item(0, intRow - 2).Value = ToText(gCount) & "回目 " & Format(Now, "yyyy/MM/dd HH:mm:ss")
                 .Rows.Add()
-                sint = eint - 1
+                intStartRow = intRow - 1
 
                 '------------------------------------------------------------------------------------
                 ' フィールド名出力
                 '------------------------------------------------------------------------------------
-                For irow As Integer = 0 To drdReader.FieldCount - 1
-                    .Item(irow, eint - 1).Value = ToText(drdReader.GetName(irow))
+                For icol As Integer = 0 To drdReader.FieldCount - 1
+                    .Item(icol, intRow - 1).Value = ToText(drdReader.GetName(icol))
                 Next
 
                 '------------------------------------------------------------------------------------
                 ' 前回データ格納行数取得
                 '------------------------------------------------------------------------------------
-                If gCount > 1 Then intLastChg = ParseInt(CStr(.Item(0, 0).Tag))
+                If gCount > 1 Then intPrevRow = ParseInt(CStr(.Item(0, 0).Tag))
 
                 '------------------------------------------------------------------------------------
                 ' シートの最終行を保持
                 '------------------------------------------------------------------------------------
-                .Item(0, 0).Tag = eint
+                .Item(0, 0).Tag = intRow
 
                 '------------------------------------------------------------------------------------
                 ' データ出力
@@ -147,7 +147,7 @@ Public Class EvidenceForm
 
                     For icol As Integer = 0 To drdReader.FieldCount - 1
 
-                        .Item(icol, eint).Value = ToText(drdReader(icol))
+                        .Item(icol, intRow).Value = ToText(drdReader(icol))
 
                         If gCount > 1 AndAlso AutoCheckBox.Checked = True Then
 
@@ -155,15 +155,15 @@ Public Class EvidenceForm
                             ' rows than the previous one (gCntArry holds that count), every cell
                             ' of the extra rows is marked changed.
                             If gCntArry(intIndex) <= intDataCount Then
-                                .Item(icol, eint).Tag = "*"
+                                .Item(icol, intRow).Tag = "*"
                             Else
                                 ' Both sides are text from ToText, so a NULL and an empty string
                                 ' compare as equal. Tag "*" marks a changed cell and "" an
                                 ' unchanged one.
-                                If .Item(icol, eint).Value = .Item(icol, intLastChg).Value Then
-                                    .Item(icol, eint).Tag = ""
+                                If .Item(icol, intRow).Value = .Item(icol, intPrevRow).Value Then
+                                    .Item(icol, intRow).Tag = ""
                                 Else
-                                    .Item(icol, eint).Tag = "*"
+                                    .Item(icol, intRow).Tag = "*"
                                 End If
                             End If
 
@@ -171,11 +171,11 @@ Public Class EvidenceForm
 
                     Next
 
-                    ' The three counters move together. eint is the row being written, intLastChg
+                    ' The three counters move together. intRow is the row being written, intPrevRow
                     ' is the same position in the previous run, and intDataCount is the number of
                     ' rows read so far.
-                    eint = eint + 1
-                    intLastChg = intLastChg + 1
+                    intRow = intRow + 1
+                    intPrevRow = intPrevRow + 1
                     intDataCount = intDataCount + 1
 
                 End While
@@ -183,7 +183,7 @@ Public Class EvidenceForm
                 '------------------------------------------------------------------------------------
                 ' 変更個所格納(前回と件数が異なっている場合)
                 '------------------------------------------------------------------------------------
-                .Item(1, 0).Tag &= sint.ToString & ":" & eint.ToString & vbTab
+                .Item(1, 0).Tag &= intStartRow.ToString & ":" & intRow.ToString & vbTab
                 ' Kept for the next run's row-count comparison; it is updated even when
                 ' auto-detection is off.
                 gCntArry(intIndex) = intDataCount
@@ -289,7 +289,7 @@ Public Class EvidenceForm
                 ' Validation runs before gCount is bumped, so a rejected start does not use up a
                 ' run number. The Exit still passes through Finally, which restores the cursor and
                 ' the button colour.
-                If GetChkType() = False Then Exit Sub
+                If CheckTableGrid() = False Then Exit Sub
 
                 LicenseCheck.CheckLicenseFile()
 
@@ -374,7 +374,7 @@ Public Class EvidenceForm
         Dim intCnt As Integer
 
         Try
-            If GetChkType() = False Then Exit Sub
+            If CheckTableGrid() = False Then Exit Sub
 
             LicenseCheck.CheckLicenseFile()
 
@@ -409,7 +409,7 @@ Public Class EvidenceForm
     '   [arguments]
     '                   無し
     '========================================================================================
-    Private Function GetChkType() As Boolean
+    Private Function CheckTableGrid() As Boolean
 
         Dim intCnt As Integer
         Dim intCnt2 As Integer
@@ -417,7 +417,7 @@ Public Class EvidenceForm
         Dim boolChk As Boolean
 
         Try
-            GetChkType = False
+            CheckTableGrid = False
             boolChk = False
 
             ' Commits an edit still in progress, so a just-typed name or tick is seen by the
@@ -482,7 +482,7 @@ Public Class EvidenceForm
             End If
 
             ' Reached only when every check passed; an exception also leaves the result False.
-            GetChkType = True
+            CheckTableGrid = True
 
         Catch ex As Exception
         End Try
@@ -499,7 +499,7 @@ Public Class EvidenceForm
         Dim intTitleNo As Integer
 
         Dim intStart As Integer
-        Dim intSutRow As Integer
+        Dim intPrevRow As Integer
         Dim strStartCell As String
         Dim strEndCell As String
 
@@ -570,8 +570,8 @@ Public Class EvidenceForm
                 ' フィールド名出力
                 '------------------------------------------------------------------------------------
                 intTitleNo = 3
-                For irow As Integer = 0 To drdReader.FieldCount - 1
-                    .SetCellValue(intLineCnt, intTitleNo, ToText(drdReader.GetName(irow)))
+                For icol As Integer = 0 To drdReader.FieldCount - 1
+                    .SetCellValue(intLineCnt, intTitleNo, ToText(drdReader.GetName(icol)))
                     intTitleNo = intTitleNo + 1
                 Next
 
@@ -596,7 +596,7 @@ Public Class EvidenceForm
                 intStart = intLineCnt
                 ' A1 must be read before it is overwritten at the end. It is 0 on a sheet's first
                 ' run, which turns off the comparison below.
-                intSutRow = ParseInt(.GetRangeText("A1"))
+                intPrevRow = ParseInt(.GetRangeText("A1"))
 
                 '------------------------------------------------------------------------------------
                 ' データ出力
@@ -617,12 +617,12 @@ Public Class EvidenceForm
                         '------------------------------------------------------------------------------------
                         ' 前回値と異なる場合はセル色反転(２回目以降処理時のみ)
                         '------------------------------------------------------------------------------------
-                        If AutoCheckBox.Checked = True AndAlso intSutRow <> 0 Then
+                        If AutoCheckBox.Checked = True AndAlso intPrevRow <> 0 Then
 
                             ' Compares against the same column of the previous run's row at the
                             ' same position. The previous-row pointer only advances while a
                             ' comparison base exists.
-                            If .GetCellText(intSutRow, intTitleNo) <> .GetCellText(intLineCnt, intTitleNo) Then
+                            If .GetCellText(intPrevRow, intTitleNo) <> .GetCellText(intLineCnt, intTitleNo) Then
                                 .SetCellInteriorColor(intLineCnt, intTitleNo, ExcelSession.ColorIndex.Yellow)
                             End If
 
@@ -635,8 +635,8 @@ Public Class EvidenceForm
                     '------------------------------------------------------------------------------------
                     ' 変更点検出行数UP（２回目以降処理時）
                     '------------------------------------------------------------------------------------
-                    If intSutRow <> 0 Then
-                        intSutRow = intSutRow + 1
+                    If intPrevRow <> 0 Then
+                        intPrevRow = intPrevRow + 1
                     End If
 
 
@@ -1131,13 +1131,13 @@ Public Class EvidenceForm
         Exit Sub
     End Sub
 
-    Public Function ExportGridToCsv(ByVal dgv1 As DataGridView, ByVal stFile As String) As Boolean
+    Public Function ExportGridToCsv(ByVal dgvSource As DataGridView, ByVal stFile As String) As Boolean
 
         ExportGridToCsv = False
 
         Try
-            Dim st1 As IO.StreamWriter
-            With dgv1
+            Dim swFile As IO.StreamWriter
+            With dgvSource
                 '出力するものは何もないので終了
                 If .ColumnCount < 1 Then Exit Function
 
@@ -1146,7 +1146,7 @@ Public Class EvidenceForm
                     My.Computer.FileSystem.DeleteFile(stFile)
                 End If
                 ' The file was deleted just above, so append mode still yields a fresh file.
-                st1 = New System.IO.StreamWriter(stFile, True, System.Text.Encoding.GetEncoding("Shift-Jis"))
+                swFile = New System.IO.StreamWriter(stFile, True, System.Text.Encoding.GetEncoding("Shift-Jis"))
 
                 Dim strRowBuf As String
                 Dim intRowCnt As Integer
@@ -1165,7 +1165,7 @@ Public Class EvidenceForm
                     strRowBuf = Replace(strRowBuf & ControlChars.Tab, "," & ControlChars.Tab, "")
                 End If
 
-                st1.WriteLine(strRowBuf)
+                swFile.WriteLine(strRowBuf)
 
                 'データ出力
                 For intRowCnt = 0 To .RowCount - 1
@@ -1179,10 +1179,10 @@ Public Class EvidenceForm
                         strRowBuf = Replace(strRowBuf & ControlChars.Tab, "," & ControlChars.Tab, "")
                     End If
 
-                    st1.WriteLine(strRowBuf)
+                    swFile.WriteLine(strRowBuf)
                 Next
 
-                st1.Close()
+                swFile.Close()
 
                 ExportGridToCsv = True
 
@@ -1197,7 +1197,7 @@ Public Class EvidenceForm
     Private Sub PreviewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewButton.Click
 
         Dim intCnt As Integer
-        Dim CcIdx As Integer
+        Dim intFileIdx As Integer
 
         Dim frmPreview As PreviewForm
         Dim strFile() As String
@@ -1224,10 +1224,10 @@ Public Class EvidenceForm
 
                         ' strFile holds ticked rows only, so its index does not match the
                         ' TableGrid row index.
-                        ReDim Preserve strFile(CcIdx)
-                        strFile(CcIdx) = strBuf
+                        ReDim Preserve strFile(intFileIdx)
+                        strFile(intFileIdx) = strBuf
 
-                        CcIdx = CcIdx + 1
+                        intFileIdx = intFileIdx + 1
                     End If
 
                 Next

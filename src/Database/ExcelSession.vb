@@ -656,19 +656,19 @@ Public Class ExcelSession
     ''' 指定されたセルに罫線を設定する
     ''' ※将来的に罫線の種類等に応じて細かく設定できるようにする必要あり
     ''' </summary>
-    ''' <param name="iRowStart">罫線を設定するセルの行</param>
-    ''' <param name="iColumnStart">罫線を設定するセルの列</param>
+    ''' <param name="iRow">罫線を設定するセルの行</param>
+    ''' <param name="iColumn">罫線を設定するセルの列</param>
     ''' <param name="bTop">上に罫線を設定するか否か</param>
     ''' <param name="bBottom">下に罫線を設定するか否か</param>
     ''' <param name="bLeft">左に罫線を設定するか否か</param>
     ''' <param name="bRight">右に罫線を設定するか否か</param>
     ''' <returns>処理結果</returns>
-    Public Function SetCellBorders(ByVal iRowStart As Integer, ByVal iColumnStart As Integer, ByVal bTop As Boolean, ByVal bBottom As Boolean, ByVal bLeft As Boolean, ByVal bRight As Boolean) As Boolean
+    Public Function SetCellBorders(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal bTop As Boolean, ByVal bBottom As Boolean, ByVal bLeft As Boolean, ByVal bRight As Boolean) As Boolean
         Try
             SetCellBorders = False
             ' Only edges whose flags are True are set; edges already on the cell are never
             ' cleared.
-            With CurrentSheet.Cells(iRowStart, iColumnStart)
+            With CurrentSheet.Cells(iRow, iColumn)
                 If bTop Then .Borders(罫線上).LineStyle = 罫線実線
                 If bBottom Then .Borders(罫線下).LineStyle = 罫線実線
                 If bLeft Then .Borders(罫線左).LineStyle = 罫線実線
@@ -683,28 +683,28 @@ Public Class ExcelSession
     ''' <summary>
     ''' 指定されたセルのアドレス(A1形式)を返す
     ''' </summary>
-    ''' <param name="iRowStart">セルの行(0以下は1とみなす)</param>
-    ''' <param name="iColumnStart">セルの列(0以下は1とみなす)</param>
+    ''' <param name="iRow">セルの行(0以下は1とみなす)</param>
+    ''' <param name="iColumn">セルの列(0以下は1とみなす)</param>
     ''' <returns>セルのアドレス</returns>
-    Public Function GetCellAddress(ByVal iRowStart As Integer, ByVal iColumnStart As Integer) As String
+    Public Function GetCellAddress(ByVal iRow As Integer, ByVal iColumn As Integer) As String
         Dim strAddress As String = String.Empty
         Try
-            Dim nRowEnd As Integer
+            Dim nRow As Integer
             ' Values of zero or less are clamped to 1 so Cells never gets an invalid index.
-            If iRowStart <= 0 Then
-                nRowEnd = 1
+            If iRow <= 0 Then
+                nRow = 1
             Else
-                nRowEnd = iRowStart
+                nRow = iRow
             End If
-            Dim nColEnd As Integer
-            If iColumnStart <= 0 Then
-                nColEnd = 1
+            Dim nColumn As Integer
+            If iColumn <= 0 Then
+                nColumn = 1
             Else
-                nColEnd = iColumnStart
+                nColumn = iColumn
             End If
             ' Address returns an absolute reference; for example row 3, column 2 gives "$B$3",
             ' which becomes "B3".
-            strAddress = Replace(CurrentSheet.Cells(nRowEnd, nColEnd).Address, "$", "")      '絶対参照の$を取り除く
+            strAddress = Replace(CurrentSheet.Cells(nRow, nColumn).Address, "$", "")      '絶対参照の$を取り除く
         Catch Exc As Exception
             HandleException(Exc)
         End Try
