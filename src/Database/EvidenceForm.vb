@@ -51,7 +51,6 @@ Public Class EvidenceForm
         Dim drdReader As Odbc.OdbcDataReader
 
         Dim strMsg As String
-        Dim strBuf As String
         Dim strSql As String
 
         Try
@@ -64,17 +63,16 @@ Public Class EvidenceForm
             '------------------------------------------------------------------------------------
             ' 実行SQL作成
             '------------------------------------------------------------------------------------
-            strBuf = ToText(TableGrid(WhereColumn.Name, intIndex).Value)
+            strSql = ToText(TableGrid(WhereColumn.Name, intIndex).Value)
             ' Each %n% placeholder is replaced with the box text as typed, and a blank or
             ' whitespace-only box leaves its placeholder in the SQL. WriteSheetData repeats the
             ' same substitution, so the two must change together.
-            If Trim(Key1Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%1%", Key1Box.Text)
-            If Trim(Key2Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%2%", Key2Box.Text)
-            If Trim(Key3Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%3%", Key3Box.Text)
-            If Trim(Key4Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%4%", Key4Box.Text)
-            If Trim(Key5Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%5%", Key5Box.Text)
-            If Trim(Key6Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%6%", Key6Box.Text)
-            strSql = strBuf
+            If Trim(Key1Box.Text) <> String.Empty Then strSql = Replace(strSql, "%1%", Key1Box.Text)
+            If Trim(Key2Box.Text) <> String.Empty Then strSql = Replace(strSql, "%2%", Key2Box.Text)
+            If Trim(Key3Box.Text) <> String.Empty Then strSql = Replace(strSql, "%3%", Key3Box.Text)
+            If Trim(Key4Box.Text) <> String.Empty Then strSql = Replace(strSql, "%4%", Key4Box.Text)
+            If Trim(Key5Box.Text) <> String.Empty Then strSql = Replace(strSql, "%5%", Key5Box.Text)
+            If Trim(Key6Box.Text) <> String.Empty Then strSql = Replace(strSql, "%6%", Key6Box.Text)
 
             '------------------------------------------------------------------------------------
             ' SQL実行
@@ -318,7 +316,6 @@ Public Class EvidenceForm
                     ' gCount is 1 only on the first run after GamenSyokika or 開く, and then every
                     ' hidden grid is rebuilt. Later runs only create grids for rows added since.
                     If gCount = 1 Then
-                        cDgv(intCnt) = Nothing
                         cDgv(intCnt) = New DataGridView
                         cDgv(intCnt).RowTemplate.ReadOnly = False
                     Else
@@ -489,7 +486,7 @@ Public Class EvidenceForm
 
     End Function
 
-    Private Function WriteSheetData(ByVal strSheet As String, ByVal strBuf As String) As Boolean
+    Private Function WriteSheetData(ByVal strSheet As String, ByVal strSql As String) As Boolean
 
         ' Writes one run of the query to sheet strSheet below the earlier runs, and colours yellow
         ' each cell that differs from the previous run.
@@ -506,7 +503,6 @@ Public Class EvidenceForm
         Dim drdReader As Odbc.OdbcDataReader
 
         Dim strMsg As String
-        Dim strSql As String
 
         Try
             '------------------------------------------------------------------------------------
@@ -522,13 +518,12 @@ Public Class EvidenceForm
 
             ' 実行SQL作成
             '------------------------------------------------------------------------------------
-            If Trim(Key1Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%1%", Key1Box.Text)
-            If Trim(Key2Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%2%", Key2Box.Text)
-            If Trim(Key3Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%3%", Key3Box.Text)
-            If Trim(Key4Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%4%", Key4Box.Text)
-            If Trim(Key5Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%5%", Key5Box.Text)
-            If Trim(Key6Box.Text) <> String.Empty Then strBuf = Replace(strBuf, "%6%", Key6Box.Text)
-            strSql = strBuf
+            If Trim(Key1Box.Text) <> String.Empty Then strSql = Replace(strSql, "%1%", Key1Box.Text)
+            If Trim(Key2Box.Text) <> String.Empty Then strSql = Replace(strSql, "%2%", Key2Box.Text)
+            If Trim(Key3Box.Text) <> String.Empty Then strSql = Replace(strSql, "%3%", Key3Box.Text)
+            If Trim(Key4Box.Text) <> String.Empty Then strSql = Replace(strSql, "%4%", Key4Box.Text)
+            If Trim(Key5Box.Text) <> String.Empty Then strSql = Replace(strSql, "%5%", Key5Box.Text)
+            If Trim(Key6Box.Text) <> String.Empty Then strSql = Replace(strSql, "%6%", Key6Box.Text)
 
             If cDatabase.ExecuteReader(strSql, drdReader, strMsg, "", 9999, 0) = False Then
                 MessageBox.Show(strMsg, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1089,7 +1084,6 @@ Public Class EvidenceForm
     '========================================================================================
     Public Sub ShowError(ByVal irrEx As Exception)
         MessageBox.Show(irrEx.Message & ControlChars.CrLf & irrEx.StackTrace, "エラー表示ダイアログ", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
-        irrEx = Nothing
     End Sub
 
     Private Sub TableGrid_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles TableGrid.CellClick
@@ -1114,7 +1108,6 @@ Public Class EvidenceForm
                 .Close()
             End With
 
-            frmWhere = Nothing
 
         Catch irrEx As Exception
             ShowError(irrEx)
@@ -1128,7 +1121,6 @@ Public Class EvidenceForm
             If e.ColumnIndex = 0 Then Exit Sub
         Catch ex As Exception
         End Try
-        Exit Sub
     End Sub
 
     Public Function ExportGridToCsv(ByVal dgvSource As DataGridView, ByVal stFile As String) As Boolean
@@ -1243,7 +1235,6 @@ Public Class EvidenceForm
                 .Close()
 
             End With
-            frmPreview = Nothing
 
 
             '------------------------------------------------------------------------------------

@@ -265,7 +265,6 @@ Public Class ExcelSession
                 ' specific is checked.
                 File.Move(WorkbookPath, WorkbookPath)
             Catch subEx As Exception
-                subEx = Nothing
                 DisplayMessage("対象のファイルは他のアプリケーションによって開かれています", スタンドアローンエラーメッセージ, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 Exit Function
             End Try
@@ -1129,7 +1128,6 @@ Public Class ExcelSession
                 End While
             End If
         Catch ex As Exception
-            ex = Nothing
         Finally
             objTarget = Nothing
         End Try
@@ -1153,7 +1151,6 @@ Public Class ExcelSession
             End If
         Catch Exc As Exception
             ' Not passed to HandleException, which would call this method again.
-            Exc = Nothing
         End Try
     End Sub
 
@@ -1169,7 +1166,6 @@ Public Class ExcelSession
             & vbNewLine & subEx.Message _
             & vbNewLine & vbNewLine & subEx.StackTrace _
             , スタンドアローンエラーメッセージ, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-        subEx = Nothing
     End Sub
 #End Region
 

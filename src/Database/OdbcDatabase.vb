@@ -148,7 +148,7 @@ Public Class OdbcDatabase
                          Optional ByVal pCommandTimeout As Int32 = 9999, _
                          Optional ByRef pElapsedMilliseconds As Long = Nothing) As Boolean
 
-        Dim pODBCCommand As New Odbc.OdbcCommand
+        Dim pODBCCommand As Odbc.OdbcCommand
 
         Try
             ExecuteReader = False
@@ -205,7 +205,7 @@ Public Class OdbcDatabase
                                     Optional ByRef pElapsedMilliseconds As Long = Nothing) As Boolean
 
         Dim pODBCDataAdapter As Odbc.OdbcDataAdapter
-        Dim pODBCCommand As New Odbc.OdbcCommand
+        Dim pODBCCommand As Odbc.OdbcCommand
 
         Try
             Dim pStopWatch As New Stopwatch
@@ -222,7 +222,6 @@ Public Class OdbcDatabase
 
             pODBCDataAdapter.Fill(pDataSet)
             pODBCDataAdapter.Dispose()
-            pODBCDataAdapter = Nothing
 
             pStopWatch.Stop()
             pElapsedMilliseconds = pStopWatch.ElapsedMilliseconds
@@ -244,7 +243,7 @@ Public Class OdbcDatabase
                             Optional ByVal pCommandTimeout As Int32 = 9999, _
                             Optional ByRef pElapsedMilliseconds As Long = Nothing) As Boolean
 
-        Dim pODBCCommand As New Odbc.OdbcCommand
+        Dim pODBCCommand As Odbc.OdbcCommand
 
         Try
             ExecuteNonQuery = False
